@@ -1,0 +1,185 @@
+' STAND-IN: Mono's chart control throws NotImplementedException in BeginInit/EndInit and draws
+' nothing. This replacement of System.Windows.Forms.DataVisualization.Charting holds only the
+' types and members that Form1 uses; the build compiles it into the program off Windows.
+Option Explicit On
+Option Strict On
+
+Imports System.Collections.ObjectModel
+Imports System.ComponentModel
+
+Namespace Global.System.Windows.Forms.DataVisualization.Charting
+
+    Public Enum AxisEnabled
+        Auto
+        [True]
+        [False]
+    End Enum
+
+    Public Enum ChartDashStyle
+        NotSet
+        Solid
+    End Enum
+
+    Public Enum SeriesChartType
+        Line
+        FastLine
+    End Enum
+
+    Public Class Chart
+        Inherits Control
+        Implements ISupportInitialize
+
+        Public ReadOnly Property ChartAreas As New ChartAreaCollection(Me)
+        Public ReadOnly Property Series As New SeriesCollection(Me)
+        Public Property BackSecondaryColor As Color
+        Public Property BorderlineColor As Color
+        Public Property BorderlineDashStyle As ChartDashStyle
+
+        Public Sub New()
+            SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.OptimizedDoubleBuffer Or
+                     ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.ResizeRedraw, True)
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            Invalidate()
+        End Sub
+    End Class
+
+    Public Class ChartAreaCollection
+        Inherits Collection(Of ChartArea)
+
+        Private ReadOnly owner As Chart
+
+        Friend Sub New(chart As Chart)
+            owner = chart
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As ChartArea)
+            item.Chart = owner
+            MyBase.InsertItem(index, item)
+        End Sub
+    End Class
+
+    Public Class SeriesCollection
+        Inherits Collection(Of Series)
+
+        Private ReadOnly owner As Chart
+
+        Friend Sub New(chart As Chart)
+            owner = chart
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As Series)
+            item.Points.Chart = owner
+            MyBase.InsertItem(index, item)
+        End Sub
+    End Class
+
+    Public Class ChartArea
+        Friend Chart As Chart
+        Public Property Name As String
+        Public ReadOnly Property AxisX As New Axis(Me)
+        Public ReadOnly Property AxisX2 As New Axis(Me)
+        Public ReadOnly Property AxisY As New Axis(Me)
+        Public ReadOnly Property AxisY2 As New Axis(Me)
+        Public ReadOnly Property Position As New ElementPosition()
+        Public ReadOnly Property InnerPlotPosition As New ElementPosition()
+    End Class
+
+    ''' <summary>Position and size in percent of the chart (Position) or of the area (InnerPlotPosition).</summary>
+    Public Class ElementPosition
+        Public Property Auto As Boolean = True
+        Public Property X As Single
+        Public Property Y As Single
+        Public Property Width As Single
+        Public Property Height As Single
+    End Class
+
+    Public Class Axis
+        Private ReadOnly area As ChartArea
+        Private min, max As Double
+
+        Friend Sub New(owner As ChartArea)
+            area = owner
+        End Sub
+
+        Public Property Enabled As AxisEnabled
+        Public Property IsLabelAutoFit As Boolean = True
+        Public Property IsStartedFromZero As Boolean = True
+        Public Property LabelAutoFitMaxFontSize As Integer = 10
+        Public ReadOnly Property LabelStyle As New LabelStyle()
+        Public ReadOnly Property MajorGrid As New Grid()
+        Public ReadOnly Property MajorTickMark As New Grid()
+
+        Public Property Minimum As Double
+            Get
+                Return min
+            End Get
+            Set(value As Double)
+                min = value
+                area.Chart?.Invalidate()
+            End Set
+        End Property
+
+        Public Property Maximum As Double
+            Get
+                Return max
+            End Get
+            Set(value As Double)
+                max = value
+                area.Chart?.Invalidate()
+            End Set
+        End Property
+    End Class
+
+    Public Class LabelStyle
+        Public Property Enabled As Boolean = True
+    End Class
+
+    ''' <summary>Grid lines and tick marks.</summary>
+    Public Class Grid
+        Public Property Enabled As Boolean = True
+        Public Property LineColor As Color = Color.Black
+    End Class
+
+    Public Class Series
+        Public Property Name As String
+        Public Property ChartArea As String
+        Public Property ChartType As SeriesChartType
+        Public Property Color As Color
+        Public Property BorderWidth As Integer = 1
+        Public ReadOnly Property Points As New DataPointCollection()
+    End Class
+
+    ''' <summary>The Y values of a series, X being their place in the list.</summary>
+    Public Class DataPointCollection
+        Friend Chart As Chart
+        Friend ReadOnly Values As New List(Of Double)
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Values.Count
+            End Get
+        End Property
+
+        Public Function AddY(yValue As Double) As Integer
+            Values.Add(yValue)
+            Chart?.Invalidate()
+            Return Values.Count - 1
+        End Function
+
+        Public Sub RemoveAt(index As Integer)
+            Values.RemoveAt(index)
+            Chart?.Invalidate()
+        End Sub
+
+        Public Sub Clear()
+            Values.Clear()
+            Chart?.Invalidate()
+        End Sub
+    End Class
+
+End Namespace
