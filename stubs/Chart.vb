@@ -46,6 +46,47 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             Invalidate()
         End Sub
+
+        ''' <summary>Grid and each series as a line: X across its points, Y between the axis limits.</summary>
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If ChartAreas.Count = 0 Then Return
+            Dim area = ChartAreas(0)
+            Dim plot = Place(Place(ClientRectangle, area.Position), area.InnerPlotPosition)
+            Dim g = e.Graphics
+            For i = 0 To 5
+                If area.AxisX.MajorGrid.Enabled Then
+                    Using pen As New Pen(area.AxisX.MajorGrid.LineColor)
+                        g.DrawLine(pen, plot.Left + plot.Width * i / 5, plot.Top, plot.Left + plot.Width * i / 5, plot.Bottom)
+                    End Using
+                End If
+                If area.AxisY.MajorGrid.Enabled Then
+                    Using pen As New Pen(area.AxisY.MajorGrid.LineColor)
+                        g.DrawLine(pen, plot.Left, plot.Top + plot.Height * i / 5, plot.Right, plot.Top + plot.Height * i / 5)
+                    End Using
+                End If
+            Next
+            Dim xSpan = area.AxisX.Maximum - area.AxisX.Minimum
+            Dim ySpan = area.AxisY.Maximum - area.AxisY.Minimum
+            If xSpan <= 0 OrElse ySpan <= 0 Then Return
+            g.SetClip(plot)
+            For Each line In Series
+                If line.Points.Count < 2 Then Continue For
+                Dim points = line.Points.Values.Select(Function(y, x) New PointF(
+                    CSng(plot.Left + (x - area.AxisX.Minimum) * plot.Width / xSpan),
+                    CSng(plot.Bottom - (y - area.AxisY.Minimum) * plot.Height / ySpan))).ToArray()
+                Using pen As New Pen(line.Color, line.BorderWidth)
+                    g.DrawLines(pen, points)
+                End Using
+            Next
+        End Sub
+
+        ''' <summary>The part of outer that position gives in percent.</summary>
+        Private Shared Function Place(outer As RectangleF, position As ElementPosition) As RectangleF
+            If position.Auto Then Return outer
+            Return New RectangleF(outer.X + outer.Width * position.X / 100, outer.Y + outer.Height * position.Y / 100,
+                                  outer.Width * position.Width / 100, outer.Height * position.Height / 100)
+        End Function
     End Class
 
     Public Class ChartAreaCollection
