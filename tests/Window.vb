@@ -90,6 +90,16 @@ Public MustInherit Class WindowTest
         timer.Dispose()
     End Sub
 
+    ''' <summary>What arrives after the action and a Show Status, up to the end of the status.</summary>
+    Protected Function StatusAfter(action As Action) As String
+        Dim text = ReceivedAfter(Sub()
+                                     action()
+                                     Form.btnStatus.PerformClick()
+                                 End Sub, "LOGGED DETECTIONS")
+        Assert.Contains("LOGGED DETECTIONS", text)
+        Return text
+    End Function
+
     ''' <summary>Text that arrives from now on, waited for until it holds the given text.</summary>
     Protected Function ReceivedAfter(action As Action, expected As String, Optional seconds As Double = 3) As String
         Dim start = Received.Length
