@@ -29,8 +29,8 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         Inherits Control
         Implements ISupportInitialize
 
-        Public ReadOnly Property ChartAreas As New ChartAreaCollection(Me)
-        Public ReadOnly Property Series As New SeriesCollection(Me)
+        Public ReadOnly Property ChartAreas As New ChartElementCollection(Of ChartArea)(Me)
+        Public ReadOnly Property Series As New ChartElementCollection(Of Series)(Me)
         Public Property BackSecondaryColor As Color
         Public Property BorderlineColor As Color
         Public Property BorderlineDashStyle As ChartDashStyle
@@ -89,8 +89,9 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         End Function
     End Class
 
-    Public Class ChartAreaCollection
-        Inherits Collection(Of ChartArea)
+    ''' <summary>The areas or the series of a chart, each told which chart holds it.</summary>
+    Public Class ChartElementCollection(Of T As ChartElement)
+        Inherits Collection(Of T)
 
         Private ReadOnly owner As Chart
 
@@ -98,29 +99,19 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
             owner = chart
         End Sub
 
-        Protected Overrides Sub InsertItem(index As Integer, item As ChartArea)
+        Protected Overrides Sub InsertItem(index As Integer, item As T)
             item.Chart = owner
             MyBase.InsertItem(index, item)
         End Sub
     End Class
 
-    Public Class SeriesCollection
-        Inherits Collection(Of Series)
-
-        Private ReadOnly owner As Chart
-
-        Friend Sub New(chart As Chart)
-            owner = chart
-        End Sub
-
-        Protected Overrides Sub InsertItem(index As Integer, item As Series)
-            item.Points.Chart = owner
-            MyBase.InsertItem(index, item)
-        End Sub
+    Public MustInherit Class ChartElement
+        Friend Chart As Chart
     End Class
 
     Public Class ChartArea
-        Friend Chart As Chart
+        Inherits ChartElement
+
         Public Property Name As String
         Public ReadOnly Property AxisX As New Axis(Me)
         Public ReadOnly Property AxisX2 As New Axis(Me)
@@ -187,18 +178,24 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class Series
+        Inherits ChartElement
+
         Public Property Name As String
         Public Property ChartArea As String
         Public Property ChartType As SeriesChartType
         Public Property Color As Color
         Public Property BorderWidth As Integer = 1
-        Public ReadOnly Property Points As New DataPointCollection()
+        Public ReadOnly Property Points As New DataPointCollection(Me)
     End Class
 
     ''' <summary>The Y values of a series, X being their place in the list.</summary>
     Public Class DataPointCollection
-        Friend Chart As Chart
+        Private ReadOnly series As Series
         Friend ReadOnly Values As New List(Of Double)
+
+        Friend Sub New(owner As Series)
+            series = owner
+        End Sub
 
         Public ReadOnly Property Count As Integer
             Get
@@ -208,18 +205,18 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
 
         Public Function AddY(yValue As Double) As Integer
             Values.Add(yValue)
-            Chart?.Invalidate()
+            series.Chart?.Invalidate()
             Return Values.Count - 1
         End Function
 
         Public Sub RemoveAt(index As Integer)
             Values.RemoveAt(index)
-            Chart?.Invalidate()
+            series.Chart?.Invalidate()
         End Sub
 
         Public Sub Clear()
             Values.Clear()
-            Chart?.Invalidate()
+            series.Chart?.Invalidate()
         End Sub
     End Class
 
