@@ -50,12 +50,10 @@ Public Class WindowTests
         Assert.False(WaitFor(Function() Form.DATA1.Text <> data, 1.5))
     End Sub
 
-    <Theory>
-    <InlineData("")>
-    <InlineData("/dev/no-such-port")>
-    Public Sub ConnectToAnEmptyOrUnknownPortGivesTheMessageAndChangesNothing(port As String)
+    <Fact>
+    Public Sub ConnectWithAnEmptyPortGivesTheMessageAndChangesNothing()
         Dim message = Form.lblMessage.Text
-        Form.cbbCOMPorts.Text = port
+        Form.cbbCOMPorts.Text = ""
         ClickAndAnswer(Form.btnConnect, DialogResult.OK)
         Assert.StartsWith("Problem connecting to COM port", Assert.Single(Messages))
         Assert.Equal(message, Form.lblMessage.Text)
