@@ -38,8 +38,17 @@ Module Logger
     <DllImport("libc")>
     Private Function tcflush(fd As Integer, queue As Integer) As Integer
     End Function
+    <DllImport("libc")>
+    Private Function tcgetattr(fd As Integer, termios As Byte()) As Integer
+    End Function
+    <DllImport("libc")>
+    Private Function tcsetattr(fd As Integer, action As Integer, termios As Byte()) As Integer
+    End Function
+    <DllImport("libc")>
+    Private Sub cfmakeraw(termios As Byte())
+    End Sub
 
-    Private Const O_RDWR = 2, O_NOCTTY = &H100, FIONREAD As UInteger = &H541B, TCIFLUSH = 0
+    Private Const O_RDWR = 2, O_NOCTTY = &H100, FIONREAD As UInteger = &H541B, TCIFLUSH = 0, TCSANOW = 0
     Private Const DateFormat = "dd/MM/yy,HH:mm:ss"
 
     Private master, slave As Integer
@@ -68,7 +77,10 @@ Module Logger
         Dim path = Marshal.PtrToStringAnsi(ptsname(master))
         ' Holding the far end open keeps its settings and the line up between connections.
         slave = openfile(path, O_RDWR Or O_NOCTTY)
-        Process.Start(New ProcessStartInfo("stty", "-F " & path & " raw -echo") With {.UseShellExecute = False}).WaitForExit()
+        Dim termios(255) As Byte                ' Raw, without echo
+        tcgetattr(slave, termios)
+        cfmakeraw(termios)
+        tcsetattr(slave, TCSANOW, termios)
         stableAt = Now.Add(ParseDelay(stabilisation))
         Console.WriteLine(path)
         Console.Out.Flush()
