@@ -208,6 +208,9 @@ Public Class Form1
             Dim t1 As New Thread(AddressOf closeserialport)
             t1.Start()
 
+            ' Stop Capture is disabled below, so close the capture file here
+            btnStopCapture_Click(sender, e)
+
             ' Disable stuffs
             btnPlay.Image = My.Resources.PLAY
             ' Leaves plotting paused, so a later connect starts without graph updates.
@@ -317,6 +320,9 @@ Public Class Form1
             SerialPort1.Write("U")
         Catch ex As Exception
             MsgBox("Problem unloading. " & ex.Message)
+            If fileopen Then             ' Close the capture file, so its data is kept
+                filewriter.Close()
+            End If
             fileopen = False
         End Try
     End Sub
@@ -378,10 +384,9 @@ Public Class Form1
             If MsgBox("Are you sure you want to synchronise time with PC?", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "WARNING") = 6 Then
                 SerialPort1.Write("T")
                 Threading.Thread.Sleep(50)
-                ' In a .NET custom format, "/" and ":" become the current culture's date and time
-                ' separators, so the text sent depends on the PC's regional settings. With "/" and
-                ' ":", the text is 17 characters in the form dd/MM/yy,HH:mm:ss.
-                SerialPort1.Write(Format(Now, "dd/MM/yy") & "," & Format(Now, "HH:mm:ss"))
+                ' The separators are escaped, so the PC's regional settings don't replace them: the
+                ' text is 17 characters in the form dd/MM/yy,HH:mm:ss.
+                SerialPort1.Write(Format(Now, "dd\/MM\/yy") & "," & Format(Now, "HH\:mm\:ss"))
                 ' reset user fields to be clean
                 inputdefaults()
             End If

@@ -25,6 +25,16 @@ Public Class CommandTests
         Assert.Matches("CLOCK SET " & Regex.Escape(Format(Now, "dd/MM/yy")) & ",\d\d:\d\d:\d\d", text)
         Assert.Contains("CLOCK " & Format(Now, "dd/MM/yy"), text)
         Assert.Equal(2, Messages.Count)
+
+        ' Regional settings with dots for the date: the logger still gets dd/MM/yy.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            text = StatusAfter(Sub() ClickAndAnswer(Form.btnSetDT, DialogResult.Yes))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Matches("CLOCK SET " & Regex.Escape(Format(Now, "dd/MM/yy")) & ",\d\d:\d\d:\d\d", text)
     End Sub
 
     <Theory>
@@ -80,8 +90,8 @@ Public Class CommandTests
         Assert.True(WaitFor(Function() Regex.IsMatch(ReceivedAfter(Sub() Form.btnUnload.PerformClick(), "END OF LOG"), entry), 15))
     End Sub
 
-    <Fact>
-    Public Sub CaptureWritesTheUnloadedLinesToTheChosenFile()
+    ''' <summary>Start Capture, answering its save dialog with a new file in the temporary folder.</summary>
+    Private Function StartCapture() As String
         Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".txt")
         Dim timer As New Timer() With {.Interval = 100}
         AddHandler timer.Tick, Sub()
@@ -96,7 +106,12 @@ Public Class CommandTests
         Form.btnStartCapture.PerformClick()
         timer.Dispose()
         Assert.True(Form.btnStopCapture.Enabled)
+        Return file
+    End Function
 
+    <Fact>
+    Public Sub CaptureWritesTheUnloadedLinesToTheChosenFile()
+        Dim file = StartCapture()
         ReceivedAfter(Sub() Form.btnUnload.PerformClick(), "END OF LOG")
         Form.btnStopCapture.PerformClick()
         Dim captured = IO.File.ReadAllText(file)
@@ -105,6 +120,26 @@ Public Class CommandTests
         Assert.Contains("END OF LOG", captured)
         Assert.DoesNotMatch("\d{5} \d{5} \d{5}", captured)
         Assert.True(Form.btnStartCapture.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub CaptureFileIsClosedOnDisconnectAndWhenUnloadFails()
+        Dim file = StartCapture()
+        ReceivedAfter(Sub() Form.btnUnload.PerformClick(), "END OF LOG")
+        Form.btnDisconnect.PerformClick()
+        Assert.Contains("END OF LOG", IO.File.ReadAllText(file))
+        IO.File.Delete(file)
+
+        Assert.True(WaitFor(Function() Not Form.SerialPort1.IsOpen, 2))
+        Connect()
+        file = StartCapture()
+        ReceivedAfter(Sub() Form.btnUnload.PerformClick(), "END OF LOG")
+        ' The port gone from under the window: the unload can't be written.
+        Form.SerialPort1.Close()
+        ClickAndAnswer(Form.btnUnload, DialogResult.OK)
+        Assert.StartsWith("Problem unloading.", Assert.Single(Messages))
+        Assert.Contains("END OF LOG", IO.File.ReadAllText(file))
+        IO.File.Delete(file)
     End Sub
 
     <Fact>
