@@ -366,8 +366,7 @@ Public Class Form1
     Private Sub btnErase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnErase.Click
         ' Erase logged data, sends an "E" command to the NORLERO
         Try
-            ' 6 is the value of MsgBoxResult.Yes, so only a Yes answer sends anything.
-            If MsgBox("Are you sure you want to ERASE LOGGED DATA?", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "WARNING") = 6 Then
+            If MsgBox("Are you sure you want to ERASE LOGGED DATA?", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "WARNING") = MsgBoxResult.Yes Then
                 SerialPort1.Write("E")
                 ' The erase goes out as "E" followed by "Y" 50 ms later.
                 Threading.Thread.Sleep(50)
@@ -381,7 +380,7 @@ Public Class Form1
 
         ' Set date and time command
         Try
-            If MsgBox("Are you sure you want to synchronise time with PC?", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "WARNING") = 6 Then
+            If MsgBox("Are you sure you want to synchronise time with PC?", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "WARNING") = MsgBoxResult.Yes Then
                 SerialPort1.Write("T")
                 Threading.Thread.Sleep(50)
                 ' The separators are escaped, so the PC's regional settings don't replace them: the
